@@ -291,7 +291,7 @@ Public Class formMain
                         If myCounter Mod progressSteps = 0 Then
                             Me.ProgBar.Value = myCounter
                             ' Lets the window repaint and handle input while the loop runs.
-                            Application.DoEvents()
+                            Windows.Forms.Application.DoEvents()
                         End If
 
                         ' A record is written when only-empty is off, or when the field is Nothing
@@ -396,7 +396,7 @@ Public Class formMain
                         ' Same progress pacing as in the company branch.
                         If myCounter Mod progressSteps = 0 Then
                             Me.ProgBar.Value = myCounter
-                            Application.DoEvents()
+                            Windows.Forms.Application.DoEvents()
                         End If
 
                         bolProceed = False
@@ -497,7 +497,7 @@ Public Class formMain
                     myObj = myDataList(myCounter)
                     If myCounter Mod progressSteps = 0 Then
                         Me.ProgBar.Value = myCounter
-                        Application.DoEvents()
+                        Windows.Forms.Application.DoEvents()
                     End If
 
                     ' myObj is an Object, so Fields is bound at run time; this lets one loop serve
@@ -558,7 +558,7 @@ Public Class formMain
             AM.Config.CompanyOnlyEmpty = Me.chkOnlyEmpty.Checked
             AM.Config.CompanyCountFullFields = Me.chkCountFullFields.Checked
             AM.Config.CompanyDigits = Me.spinDigits.Value
-            AM.Config.CompanyActField = Me.comboActField.SelectedValue
+            AM.Config.CompanyActField = Me.comboActField.SelectedValue & ""
             If Me.optCurrentLookup.Checked Then
                 AM.Config.CompanyWhichContacts = 0
             ElseIf Me.optCurrentContact.Checked Then
@@ -575,7 +575,7 @@ Public Class formMain
             AM.Config.OnlyEmpty = Me.chkOnlyEmpty.Checked
             AM.Config.CountFullFields = Me.chkCountFullFields.Checked
             AM.Config.Digits = Me.spinDigits.Value
-            AM.Config.ActField = Me.comboActField.SelectedValue
+            AM.Config.ActField = Me.comboActField.SelectedValue & ""
             If Me.optCurrentLookup.Checked Then
                 AM.Config.WhichContacts = 0
             ElseIf Me.optCurrentContact.Checked Then
