@@ -8,16 +8,11 @@ Imports System.Windows.Forms
 Namespace Janus.Windows.Common
     Public Enum VisualStyle
         Standard
-        Office2003
         Office2007
-        OfficeXP
     End Enum
 
     Public Enum OfficeColorScheme
         Blue
-        Silver
-        Black
-        Custom
     End Enum
 
     Public Class JanusColorScheme
@@ -42,16 +37,12 @@ End Namespace
 Namespace Janus.Windows.UI
     Public Enum VisualStyle
         Standard
-        Office2003
         Office2007
         OfficeXP
     End Enum
 
     Public Enum OfficeColorScheme
         Managed
-        Blue
-        Silver
-        Black
     End Enum
 End Namespace
 
@@ -64,7 +55,6 @@ Namespace Janus.Windows.UI.Tab
     Public Enum TabVisualStyle
         Standard
         Office2003
-        Office2007
     End Enum
 
     Public Class UITabPage
@@ -227,14 +217,12 @@ End Namespace
 Namespace Janus.Windows.GridEX
     Public Enum VisualStyle
         Standard
-        Office2003
         Office2007
     End Enum
 
     Public Enum TextAlignment
         Near
         Far
-        Center
     End Enum
 
     Public Enum InheritableBoolean
@@ -245,7 +233,6 @@ Namespace Janus.Windows.GridEX
 
     Public Enum ButtonAppearance
         Regular
-        Flat
     End Enum
 
     Public Enum ScrollBars
