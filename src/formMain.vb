@@ -514,8 +514,8 @@ Public Class formMain
                         Next
                         AM.Log("--> " & myVal)
                         ' Val("") is 0, so values without digits never raise the maximum above its
-                        ' start of 0.
-                        If MyMaxValue < Val(myVal) Then
+                        ' start of 0. Numbers whose next step the start value cannot hold are passed over.
+                        If MyMaxValue < Val(myVal) AndAlso Val(myVal) + spinInterval.Value <= spinStartValue.Maximum Then
                             MyMaxValue = Val(myVal)
                         End If
 

@@ -138,6 +138,20 @@ Public Class DialogTests
         End Using
     End Sub
 
+    ''' <summary>Anna's phone number gives 49891234567, beyond the start value's range: it is
+    ''' passed over, and Ben's 123 is the highest.</summary>
+    <Fact>
+    Public Sub MaximumPassesOverNumbersBeyondTheStartValuesRange()
+        Using t As New TestHost()
+            t.AM.AppFramework.Contacts.GetContactFieldDescriptor("CustomerNo", True).SetValue(t.Host.CurrentContactList(0), "+49 89 1234567")
+            Using form As formMain = t.OpenDialog(False)
+                Choose(form, "CustomerNo")
+                Assert.StartsWith("This function returns the maximal value", Click(form, "cmdGetMax", DialogResult.Yes))
+                Assert.Equal(124, Find(Of NumericUpDown)(form, "spinStartValue").Value)
+            End Using
+        End Using
+    End Sub
+
     <Fact>
     Public Sub EachSetOfSettingsIsShownAgainWhenTheDialogReopens()
         Using t As New TestHost()

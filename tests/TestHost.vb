@@ -51,17 +51,16 @@ Public Class TestHost
         Return CType(form.Controls.Find(name, True)(0), T)
     End Function
 
-    ''' <summary>Runs action; the first window that match finds while it runs goes to handle,
-    ''' which must close it. Returns whether there was one.</summary>
+    ''' <summary>Runs action; each window that match finds while it runs goes to handle, which
+    ''' must close it. Returns whether there was one.</summary>
     Public Shared Function WhileShown(ByVal action As Action, ByVal match As Func(Of Form, Boolean), ByVal handle As Action(Of Form)) As Boolean
         Dim failure As Exception = Nothing
-        Dim seen As Boolean = False
+        Dim seen As New List(Of Form)
         Dim timer As New Timer With {.Interval = 50}
         AddHandler timer.Tick, Sub()
-                                   Dim form As Form = Windows.Forms.Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso match(f))
+                                   Dim form As Form = Windows.Forms.Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso match(f) AndAlso Not seen.Contains(f))
                                    If form Is Nothing Then Return
-                                   timer.Stop()
-                                   seen = True
+                                   seen.Add(form)
                                    Try
                                        handle(form)
                                    Catch ex As Exception
@@ -76,11 +75,11 @@ Public Class TestHost
             timer.Dispose()
         End Try
         If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
-        Return seen
+        Return seen.Any()
     End Function
 
-    ''' <summary>Runs action and answers the message box it shows; gives back its message, or
-    ''' Nothing when there was none.</summary>
+    ''' <summary>Runs action and answers the message boxes it shows; gives back the last one's
+    ''' message, or Nothing when there was none.</summary>
     Public Shared Function Answer(ByVal result As DialogResult, ByVal action As Action) As String
         Dim message As String = Nothing
         WhileShown(action, Function(f) f.GetType().Name = "MessageBoxForm",
