@@ -69,8 +69,8 @@ Public Class Plugin : Implements IPlugin
 				AM.gLicenser.KeyNotValid = true
 			End If
 		End if
-		Dim Version As New formMain(AM, false)
-		Version.ShowDialog(Form.ActiveForm)
+		Dim contactForm As New formMain(AM, false)
+		contactForm.ShowDialog(Form.ActiveForm)
 	End Sub
 
 	Public Sub ButtonCompanyClick(ByVal Text As String)
