@@ -52,27 +52,27 @@ Public Class formMain
         Try
             Dim dynval As Long = Me.spinStartValue.Value
             Dim DataRow As DataRow
-            Dim DynIncrement As Integer = Me.spinInterval.Value
+            Dim myInterval As Integer = Me.spinInterval.Value
             Dim PreviewValue As String
             Dim i As Integer
-            Dim dynString As String
+            Dim zeroString As String
             ' Clear removes only the rows; the single column added in formMain_Load stays.
             DT.Clear()
 
-            dynString = ""
+            zeroString = ""
             For i = 1 To Me.spinDigits.Value
-                dynString = dynString & "0"
+                zeroString = zeroString & "0"
             Next
             'Eine kleine Vorschau der kommenden Nummern
             For i = 0 To 10
                 PreviewValue = Me.txtPrefix.Text
                 If Me.chkLeadingZeros.Checked Then
-                    PreviewValue = PreviewValue & Format(dynval, dynString)
+                    PreviewValue = PreviewValue & Format(dynval, zeroString)
                 Else
                     PreviewValue = PreviewValue & CStr(dynval)
                 End If
                 PreviewValue = PreviewValue & Me.txtSuffix.Text
-                dynval += DynIncrement
+                dynval += myInterval
                 DataRow = DT.NewRow
                 ' Index 0 is the only column, so the language-dependent column name does not
                 ' matter here. Before formMain_Load has added the column this line throws, and the
